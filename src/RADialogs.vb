@@ -58,13 +58,13 @@ Public Class clsAnalyserSettings
     ''' graphic tool for joints
     ''' </summary>
     ''' <remarks></remarks>
-    Public eGraphicJoint As GA.Global.enmGraphicTool
+    Public eGraphicJoint As enmGraphicTool
 
     ''' <summary>
     ''' graphic tool for laterals
     ''' </summary>
     ''' <remarks></remarks>
-    Public eGraphicLateral As GA.Global.enmGraphicTool
+    Public eGraphicLateral As enmGraphicTool
 
     ''' <summary>
     ''' minimal required probabilty to assume a lateral
@@ -93,8 +93,8 @@ Public Class clsAnalyserSettings
         oPenLaterals = New Pen(Color.Red, 2)
         sCodeJoint = ""
         sCodeLateral = ""
-        eGraphicJoint = GA.Global.enmGraphicTool.Rectangle
-        eGraphicLateral = GA.Global.enmGraphicTool.Measure3D
+        eGraphicJoint = enmGraphicTool.Rectangle
+        eGraphicLateral = enmGraphicTool.Measure3D
         iMinLateralProbabilty = 50
     End Sub
 
@@ -189,13 +189,13 @@ Public Class clsAnalyserSettings
             If ar.Length > 12 Then
                 eGraphicJoint = String2GraphicTool(ar(12))
             Else
-                eGraphicJoint = GA.Global.enmGraphicTool.Rectangle
+                eGraphicJoint = enmGraphicTool.Rectangle
             End If
 
             If ar.Length > 13 Then
                 eGraphicLateral = String2GraphicTool(ar(13))
             Else
-                eGraphicLateral = GA.Global.enmGraphicTool.Measure3D
+                eGraphicLateral = enmGraphicTool.Measure3D
             End If
 
             If ar.Length > 14 Then
