@@ -292,7 +292,7 @@ Public Class clsPrintCell
                 Dim heigthPerLine As Single = fontValue.GetHeight()
                 Dim painHeight As Single = valueLines * heigthPerLine
                 Dim yStartValue As Int32 = Math.Floor((valueLines * lineheight - painHeight) / 2.0F)
-                Dim rectF As New RectangleF(rect.X, rect.Y + (labelLines * lineheight), rect.Width, painHeight + 2)
+                Dim rectF As New RectangleF(rect.X, rect.Y + (labelLines * lineheight) + yStartValue, rect.Width, painHeight + 2)
 
                 g.DrawString(value, fontValue, Brushes.Black, rectF, sf)
             End If
