@@ -296,6 +296,8 @@ Public Class clsPrintCell
 
                 g.DrawString(value, fontValue, Brushes.Black, rectF, sf)
             End If
+            pen.Dispose()
+            sf.Dispose()
         End If
 
         ' Draw Separator
@@ -560,7 +562,7 @@ Public Structure sSSPos
             If invertDistMM = 0 Then
                 GetString = (DistMM / 1000).ToString("0.000").Replace(".", TORLATIX.Core.clsGbz.DECSEP) & " m, " & clock.ToString & " h"
             Else
-                GetString = ((invertDistMM - DistMM) / 1000).ToString("0.000").Replace(".", TORLATIX.Core.clsGbz.DECSEP) & " m, " & clock.ToString & "h"
+                GetString = ((invertDistMM - DistMM) / 1000).ToString("0.000").Replace(".", TORLATIX.Core.clsGbz.DECSEP) & " m, " & clock.ToString & " h"
             End If
         Else
             If invertDistMM = 0 Then
