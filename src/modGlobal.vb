@@ -34,11 +34,9 @@ Public Module modGlobal
     ''' </summary>
     Public Function ClockH2AngleDEG(ByVal hour As Double) As Double
         If hour > 12 Then hour -= 12
-        Dim dAnzeigeProzent As Double
-        dAnzeigeProzent = hour / 12
         ' CInt rounds to whole degrees, so one degree equals two clock minutes; 1.01 h gives 30.3,
         ' rounded to 30, then (360 - 30 + 90) Mod 360 = 60.
-        Return CInt((360 - (CInt(dAnzeigeProzent * 360)) + 90) Mod 360)
+        Return (360 - CInt(hour / 12 * 360) + 90) Mod 360
     End Function
     Public Function ClockH2AngleRAD(ByVal hour As Double) As Double
         Return Math.PI / 180 * ClockH2AngleDEG(hour)
@@ -239,7 +237,7 @@ Public Module modGlobal
     ''' opaque black; fewer than three parts throws.
     ''' </summary>
     Public Sub String2Pen(ByRef oPen As Pen, ByVal str As String)
-        Dim sNew() As String = str.Split(CChar(";"))
+        Dim sNew() As String = str.Split(";"c)
         oPen.Width = clsNum.ToSng(sNew(0))
         ' ToArgb packs alpha in the top byte, so opaque colours are negative integers.
         oPen.Color = Color.FromArgb(clsNum.ToInt(sNew(1)))
@@ -308,7 +306,7 @@ Public Module modGlobal
                     Try
                         fi.Attributes = FileAttributes.Normal
                     Catch ex As Exception
-                        clsMB.ErrMsg("Changing file attributes failed of file:" & sTo & vbCrLf & "Exception: " & ex.Message.ToString & vbCrLf & "File copy from " & sFrom & vbCrLf & "to " & sTo & " failed.")
+                        clsMB.ErrMsg("Changing file attributes failed of file:" & sTo & vbCrLf & "Exception: " & ex.Message & vbCrLf & "File copy from " & sFrom & vbCrLf & "to " & sTo & " failed.")
                         Exit Sub
                     End Try
                 End If
@@ -317,7 +315,7 @@ Public Module modGlobal
                 clsMB.ErrMsg("The file to copy doesn't exist: " & sFrom)
             End If
         Catch ex As Exception
-            clsMB.ErrMsg("Failed to copy into: " & sTo & vbCrLf & "Exception: " & ex.Message.ToString)
+            clsMB.ErrMsg("Failed to copy into: " & sTo & vbCrLf & "Exception: " & ex.Message)
         End Try
     End Sub
 
@@ -332,13 +330,13 @@ Public Module modGlobal
                 Try
                     fi.Attributes = FileAttributes.Normal
                 Catch ex As Exception
-                    clsMB.ErrMsg("Changing file attributes failed of file:" & sFile & vbCrLf & "Exception: " & ex.Message.ToString)
+                    clsMB.ErrMsg("Changing file attributes failed of file:" & sFile & vbCrLf & "Exception: " & ex.Message)
                     Exit Sub
                 End Try
                 File.Delete(sFile)
             End If
         Catch ex As Exception
-            clsMB.ErrMsg("Failed to delete the file: " & sFile & vbCrLf & "Exception: " & ex.Message.ToString)
+            clsMB.ErrMsg("Failed to delete the file: " & sFile & vbCrLf & "Exception: " & ex.Message)
         End Try
     End Sub
 #End Region
