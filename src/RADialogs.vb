@@ -18,14 +18,14 @@ Public Class clsAnalyserSettings
 
     ''' <summary>
     ''' format String for printing detected joint lengths
-    ''' lther have to be formated like "0.00"
+    ''' lengths have to be formatted like "0.00"
     ''' </summary>
     ''' <remarks></remarks>
     Public sLabelJoint As String
 
     ''' <summary>
     ''' format String for printing detected lateral lengths
-    ''' lther have to be formated like "0.00"
+    ''' lengths have to be formatted like "0.00"
     ''' </summary>
     ''' <remarks></remarks>
     Public sLabelLateral As String
@@ -74,7 +74,7 @@ Public Class clsAnalyserSettings
 
 #End Region
 
-#Region "Construtors"
+#Region "Constructors"
 
     ''' <summary>
     ''' Load changes the width, colour and dash of the existing pens, so the field initialisers must
@@ -207,7 +207,7 @@ Public Class clsAnalyserSettings
         Catch ex As Exception
             ' Fields assigned before the failing conversion keep their new values. The remaining
             ' fields keep their previous ones.
-            TORLATIX.Core.clsMB.ErrMsg(ex.ToString & Chr(13) & Chr(10) & sInput)
+            TORLATIX.Core.clsMB.ErrMsg(ex.ToString & vbCrLf & sInput)
 
         End Try
     End Sub
@@ -276,23 +276,23 @@ Public Class clsPrintCell
             pen.DashStyle = Drawing2D.DashStyle.Dash
 
             If label <> "" And labelLines > 0 Then
-                Dim heigthPerLine As Single = fontLabel.GetHeight()
-                Dim painHeight As Single = labelLines * heigthPerLine
+                Dim heightPerLine As Single = fontLabel.GetHeight()
+                Dim paintHeight As Single = labelLines * heightPerLine
                 ' The label is centred in its share of the height. For a height of 60 with 1 label
                 ' and 2 value lines, lineheight is 20. With a font height of 14 the offset is
                 ' (20-14)/2-0.5 = 2.5, which rounds to 2.
-                Dim yStartLabel As Int32 = ((labelLines * lineheight - painHeight) / 2.0F) - 0.5
-                Dim rectF As New RectangleF(rect.X, rect.Y + yStartLabel, rect.Width, painHeight + 2)
+                Dim yStartLabel As Int32 = ((labelLines * lineheight - paintHeight) / 2.0F) - 0.5
+                Dim rectF As New RectangleF(rect.X, rect.Y + yStartLabel, rect.Width, paintHeight + 2)
 
                 g.DrawString(label, fontLabel, Brushes.Black, rectF, sf)
             End If
 
             ' Draw Value
             If value <> "" And valueLines > 0 Then
-                Dim heigthPerLine As Single = fontValue.GetHeight()
-                Dim painHeight As Single = valueLines * heigthPerLine
-                Dim yStartValue As Int32 = Math.Floor((valueLines * lineheight - painHeight) / 2.0F)
-                Dim rectF As New RectangleF(rect.X, rect.Y + (labelLines * lineheight) + yStartValue, rect.Width, painHeight + 2)
+                Dim heightPerLine As Single = fontValue.GetHeight()
+                Dim paintHeight As Single = valueLines * heightPerLine
+                Dim yStartValue As Int32 = Math.Floor((valueLines * lineheight - paintHeight) / 2.0F)
+                Dim rectF As New RectangleF(rect.X, rect.Y + (labelLines * lineheight) + yStartValue, rect.Width, paintHeight + 2)
 
                 g.DrawString(value, fontValue, Brushes.Black, rectF, sf)
             End If
@@ -509,7 +509,7 @@ Public Structure sSSPos
             ' Atan2 returns radians in -π..π, so this maps the angle back into 0..12 hours. For
             ' example (x=0, y=r) gives 21 - 9 = 12, which is 0 after Mod; the ClockH setter then
             ' turns it into 12. (x=r, y=0) gives 3. Both come back unchanged through GetDegrees.
-            ClockH() = ((21 - (deg + Math.PI) * 6 / Math.PI) Mod 12)
+            ClockH = ((21 - (deg + Math.PI) * 6 / Math.PI) Mod 12)
 
         End Set
     End Property
